@@ -12,6 +12,25 @@ Partial Public Class ChoixSite
 
     Public FrmIMPORT_DSC As Importation
 
+    Private Sub ButtonValider_Click(sender As Object, e As EventArgs) Handles ButtonValider.Click
+        If Trim(TextBoxEan.Text) = "" Then Exit Sub
+        ' Every exit path of lancement_par_a_pV5 enables both again.
+        TextBoxEan.Enabled = False
+        ButtonValider.Enabled = False
+        PictureBoxOk.Visible = False
+        lbResultScan.Text = ""
+        Me.lancement_par_a_pV5(Trim(TextBoxEan.Text))
+    End Sub
+
+    Private Sub TextBoxEan_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBoxEan.KeyUp
+        ' A scanner ends the barcode with Enter.
+        If e.KeyCode = Keys.Enter Then
+            If ButtonValider.Enabled = True Then
+                ButtonValider.PerformClick()
+            End If
+        End If
+    End Sub
+
     Private Sub lancement_par_a_pV5(ByVal Nisbn As String)
 
         ' Stays True for the whole lookup. Each Exit Sub below and the normal end of the method

@@ -280,7 +280,7 @@ Partial Public Class ChoixSite
 
                 Try
                     stream = WC.OpenRead(ImageJacket)
-                    FrmIMPORT_DSC.PictureBoxLivre.Image = Image.FromStream(stream)
+                    FrmIMPORT_DSC.PictureBoxLivre.Image = System.Drawing.Image.FromStream(stream)
                     stream.Dispose()
 
                 Catch ex As Exception

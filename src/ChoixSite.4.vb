@@ -176,4 +176,68 @@ Partial Public Class ChoixSite
         Public Property DisplayAmount As String
     End Class
 
+    Public Class Brand
+        Public Property DisplayValue As String
+        Public Property Label As String
+        Public Property Locale As String
+    End Class
+
+    Public Class Contributor
+        Public Property Locale As String
+        Public Property Name As String
+        Public Property Role As String
+        Public Property RoleType As String
+    End Class
+
+    Public Class Large
+        Public Property URL As String
+    End Class
+
+    Public Class Primary
+        Public Property Large As Large
+    End Class
+
+    Public Class Images
+        Public Property Primary As Primary
+    End Class
+
+    Public Class Listing
+        Public Property Availability As Availability
+        Public Property Condition As Condition
+        Public Property DeliveryInfo As DeliveryInfo
+        Public Property MerchantInfo As MerchantInfo
+        Public Property Price As Price
+    End Class
+
+    Public Class Offers
+        Public Property Listings As Listing()
+    End Class
+
+    Public Class BrowseNode
+        Public Property ContextFreeName As String
+    End Class
+
+    Public Class BrowseNodeInfo
+        Public Property BrowseNodes As BrowseNode()
+    End Class
+
+    Public Class Item
+        Public Property BrowseNodeInfo As BrowseNodeInfo
+        Public Property DetailPageURL As String
+        Public Property Images As Images
+        Public Property ItemInfo As ItemInfo
+        Public Property Offers As Offers
+    End Class
+
+    Public Class SearchResult
+        Public Property Items As Item()
+    End Class
+
+    ''' <summary>
+    ''' The root of the barcode-lookup response.
+    ''' </summary>
+    Public Class Example
+        Public Property SearchResult As SearchResult
+    End Class
+
 End Class

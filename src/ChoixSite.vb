@@ -32,7 +32,7 @@ Private routine_en_cours As Boolean
     Friend WithEvents Seq As DataGridViewTextBoxColumn
     Friend WithEvents Image As DataGridViewImageColumn
 
-    Private Sub Button5_Click_6(sender As Object, e As EventArgs)
+    Private Sub Button5_Click_6(sender As Object, e As EventArgs) Handles Button5.Click
         If Accueil.CHAINE_CONNECTEUR.Contains("apple") Then
             MsgBox("connecteur suspendu")
         Else
@@ -46,19 +46,19 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs)
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles ButtonAide.Click, ButtonAide_TMDb.Click
         Help.ShowHelp(Me, "Aide-Ma-CdthequePro.chm", HelpNavigator.Topic, "html/ImportInternet.htm")
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Help.ShowHelp(Me, "Aide-Ma-CdthequePro.chm", HelpNavigator.Topic, "html/ImportInternet.htm")
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click, Button8.Click
         Me.Close()
     End Sub
 
-    Private Sub OkBouton_Click(sender As Object, e As EventArgs)
+    Private Sub OkBouton_Click(sender As Object, e As EventArgs) Handles OkBouton.Click
         ' Both counters are raised before any check, so every click counts, including clicks that
         ' end up blocked or have empty fields. Val gives 0 for a missing or non-numeric value, so
         ' a lost counter restarts at 1.
@@ -128,6 +128,7 @@ Private routine_en_cours As Boolean
                     lbresult.Visible = True
                     PictureBox6.Visible = False
                     AUTORISER_CLEAR_SUR_FOCUS = True
+                    routine_en_cours = False
                     TextBoxEan.Enabled = True
                     TextBoxEan.Focus()
                     LANCEMENT_EN_COURS = False
@@ -221,6 +222,7 @@ Private routine_en_cours As Boolean
                     ' After a search with no result, the next focus on TextBoxArtiste clears the
                     ' fields once.
                     AUTORISER_CLEAR_SUR_FOCUS = True
+                    routine_en_cours = False
                     TextBoxEan.Enabled = True
                     TextBoxEan.Focus()
                     LANCEMENT_EN_COURS = False
@@ -305,7 +307,7 @@ Private routine_en_cours As Boolean
     End Sub
 
 
-    Private Sub PictureBox6Paint(sender As Object, e As PaintEventArgs)
+    Private Sub PictureBox6Paint(sender As Object, e As PaintEventArgs) Handles PictureBox6.Paint
         ' This advances the animation frames of anim. Each paint then draws a copy with white made
         ' transparent.
         ImageAnimator.UpdateFrames()
@@ -317,11 +319,11 @@ Private routine_en_cours As Boolean
     Private Sub Animate(o As Object, e As EventArgs)
         PictureBox6.Invalidate()
     End Sub
-    Private Sub TextBoxAnnee_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxAnnee_GotFocus(sender As Object, e As EventArgs) Handles TextBoxAnnee.GotFocus
 
     End Sub
 
-    Private Sub TextBoxAnnee_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBoxAnnee_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBoxAnnee.KeyPress
 
         ' Control characters such as Backspace and the digits 0–9 go through. Every other key is
         ' dropped.
@@ -334,7 +336,7 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub TextBoxAnnee_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub TextBoxAnnee_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBoxAnnee.KeyUp
 
         If e.KeyCode = Keys.Enter Then
             ' Enter starts a search only while OkBouton is enabled.
@@ -348,7 +350,7 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub TextBoxAnnee_Validated(sender As Object, e As EventArgs)
+    Private Sub TextBoxAnnee_Validated(sender As Object, e As EventArgs) Handles TextBoxAnnee.Validated
         Dim AnneeInit As String
         AnneeInit = TextBoxAnnee.Text
         ' Val gives 0 for text that is empty or not a number, so the field is also cleared then.
@@ -358,7 +360,7 @@ Private routine_en_cours As Boolean
         End If
 
     End Sub
-    Private Sub TextBoxArtiste_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxArtiste_GotFocus(sender As Object, e As EventArgs) Handles TextBoxArtiste.GotFocus
         ' Clearing waits until no search is running, and the flag is reset first, so it happens
         ' only once.
         If Not routine_en_cours And AUTORISER_CLEAR_SUR_FOCUS = True Then
@@ -368,7 +370,7 @@ Private routine_en_cours As Boolean
 
     End Sub
 
-    Private Sub TextBoxArtiste_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub TextBoxArtiste_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBoxArtiste.KeyUp
         If e.KeyCode = Keys.Enter Then
             If OkBouton.Enabled = True Then
                 OkBouton.PerformClick()
@@ -380,11 +382,11 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub TextBoxAlbum_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TextBoxAlbum_GotFocus(sender As Object, e As EventArgs) Handles TextBoxAlbum.GotFocus
 
     End Sub
 
-    Private Sub TextBoxAlbum_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub TextBoxAlbum_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBoxAlbum.KeyUp
         If e.KeyCode = Keys.Enter Then
             If OkBouton.Enabled = True Then
                 OkBouton.PerformClick()
@@ -396,7 +398,7 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         ' This guard lets only one selection happen per search. OkBouton_Click resets it to False.
         If FILM_CHOISI = True Then
             Exit Sub
@@ -407,7 +409,7 @@ Private routine_en_cours As Boolean
         Me.Requete_finale_DISCOG((DataGridView1.CurrentRow.Cells("Seq").Value - 1).ToString())
     End Sub
 
-    Private Sub DataGridView1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub DataGridView1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Enter Then
             If FILM_CHOISI = True Then
                 Exit Sub
@@ -419,6 +421,21 @@ Private routine_en_cours As Boolean
             ' This keeps the grid from also handling the Enter key after the selection is made.
             e.SuppressKeyPress = True
         End If
+    End Sub
+
+    Private Sub ChoixSite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        dtods = New DTOD
+        FrmIMPORT_DSC = New Importation
+        anim = PictureBox6.Image
+        ImageAnimator.Animate(anim, AddressOf Animate)
+        Me.Reset_Champs()
+    End Sub
+
+    ''' <summary>
+    ''' Sends the result of a lookup to the log service. A failure to reach it is ignored.
+    ''' </summary>
+    Public Sub EnvoyerPHP_EAN(ByVal Statut As String, ByVal Source As String, ByVal Detail As String)
+        Accueil.EnvoyerPHP2(Statut, Source & "|" & Detail)
     End Sub
 
 End Class
