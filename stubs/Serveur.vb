@@ -26,22 +26,26 @@ Public Module Serveur
         Ecouteur = New HttpListener
         Ecouteur.Prefixes.Add("http://127.0.0.1:" & Port & "/")
         Ecouteur.Start()
-        Dim Fil As New Threading.Thread(AddressOf Ecouter) With {.IsBackground = True}
-        Fil.Start(Ecouteur)
+        Ecouteur.BeginGetContext(AddressOf Recevoir, Ecouteur)
     End Sub
 
     Public Sub Arreter()
         Ecouteur.Close()
     End Sub
 
-    Private Sub Ecouter(ByVal Lui As Object)
-        Dim E As HttpListener = Lui
-        While E.IsListening
-            Try
-                Repondre(E.GetContext())
-            Catch ex As Exception
-            End Try
-        End While
+    Private Sub Recevoir(ByVal Appel As IAsyncResult)
+        Dim E As HttpListener = Appel.AsyncState
+        Dim Contexte As HttpListenerContext
+        Try
+            Contexte = E.EndGetContext(Appel)
+        Catch ex As Exception
+            Exit Sub
+        End Try
+        E.BeginGetContext(AddressOf Recevoir, E)
+        Try
+            Repondre(Contexte)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Repondre(ByVal Contexte As HttpListenerContext)

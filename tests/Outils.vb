@@ -8,6 +8,42 @@ Imports Collec
 Module Outils
 
     Private SERVEUR_DEMARRE As Boolean
+    Private ReadOnly TRAVAUX As New Concurrent.BlockingCollection(Of Action)
+    Private FIL_ECRAN As Threading.Thread
+
+    ''' <summary>
+    ''' Runs Test on the one thread that holds every window of the run, as the program has one.
+    ''' </summary>
+    Sub Executer(ByVal Test As Action)
+        If FIL_ECRAN Is Nothing Then
+            FIL_ECRAN = New Threading.Thread(Sub()
+                                                 For Each Travail In TRAVAUX.GetConsumingEnumerable()
+                                                     Travail()
+                                                 Next
+                                             End Sub) With {.IsBackground = True}
+            FIL_ECRAN.SetApartmentState(Threading.ApartmentState.STA)
+            FIL_ECRAN.Start()
+            ' Mono's unload of the test domain hangs while these threads still run.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                               If SERVEUR_DEMARRE Then ServeurRemplacement.Serveur.Arreter()
+                                                               TRAVAUX.Add(AddressOf Application.Exit)
+                                                               TRAVAUX.CompleteAdding()
+                                                               FIL_ECRAN.Join()
+                                                           End Sub
+        End If
+        Dim Erreur As Exception = Nothing
+        Dim Fin As New Threading.ManualResetEventSlim
+        TRAVAUX.Add(Sub()
+                        Try
+                            Test()
+                        Catch ex As Exception
+                            Erreur = ex
+                        End Try
+                        Fin.Set()
+                    End Sub)
+        Fin.Wait()
+        If Erreur IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Erreur).Throw()
+    End Sub
 
     ''' <summary>
     ''' The main form's default instance, as the window reaches it.
