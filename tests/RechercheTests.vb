@@ -106,14 +106,18 @@ Public Class RechercheTests
                  Assert.Equal("1", Accueil.readcleglo())
                  Assert.Equal("", F.lbresult.Text)
                  F.TextBoxArtiste.Text = "voyageurs"
+                 F.OkBouton.PerformClick()
+                 Assert.Equal(2, Grille(F).RowCount)
+                 ' A refused search sends no request, so the last results stay listed.
+                 F.TextBoxArtiste.Text = "claire"
                  SaveSetting("pctd", "ListItem", "NBL", "50")
                  F.OkBouton.PerformClick()
-                 Assert.Equal(0, Grille(F).RowCount)
+                 Assert.Equal("Les Voyageurs", Grille(F).Rows(0).Cells("Artiste").Value)
                  Assert.Contains("DIS-MAXI50", DernierJournal())
                  SaveSetting("pctd", "ListItem", "NBL", "0")
                  Accueil.savcleglo("398")
                  F.OkBouton.PerformClick()
-                 Assert.Equal(0, Grille(F).RowCount)
+                 Assert.Equal("Les Voyageurs", Grille(F).Rows(0).Cells("Artiste").Value)
                  Assert.Contains("DIS-MAXI400", DernierJournal())
                  F.Close()
                  End Sub)
