@@ -50,8 +50,8 @@ Partial Public Class ChoixSite
         End Try
 
         ' The release date comes first, the year is the fallback.
-        Dim stock_date As String = ConvertStringEnAnnee(CStr(Fiche("released")))
-        If stock_date = "" Then stock_date = ConvertStringEnAnnee(CStr(Fiche("year")))
+        Dim stock_date As String = ConvertStringEnAnnee(Convert.ToString(Fiche("released")))
+        If stock_date = "" Then stock_date = ConvertStringEnAnnee(Convert.ToString(Fiche("year")))
 
         ' The primary image, else the first one.
         Dim stock_url As String = ""
