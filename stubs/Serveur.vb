@@ -120,7 +120,7 @@ Public Module Serveur
                     .uri = "/release/" & CStr(Fiche("id"))}))
             End If
         Next
-        Return New JObject(New JProperty("pagination", New JObject(New JProperty("items", Resultats.Count))), New JProperty("results", Resultats))
+        Return New JObject(New JProperty("results", Resultats))
     End Function
 
     Private Function Release(ByVal Fiche As JObject, ByVal Base As String) As JObject
