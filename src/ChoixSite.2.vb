@@ -121,8 +121,14 @@ Partial Public Class ChoixSite
         Dim stock_auteur5 As String = ""
         Dim stock_les_sucettes As String = ""
         Dim stock_mentions_legales As String = ""
-        ' With zero or one item, index 0 is used and no scoring takes place.
-        Dim nems As Integer = s_amz_v5.SearchResult.Items.Length
+        ' With zero or one item, index 0 is used and no scoring takes place. A reply without an
+        ' item list counts as zero items, so it ends as "Fiche introuvable".
+        Dim nems As Integer
+        Try
+            nems = s_amz_v5.SearchResult.Items.Length
+        Catch ex As Exception
+            nems = 0
+        End Try
         Dim choix_resultat_amazon As Integer = 0
         If nems > 1 Then
 

@@ -81,6 +81,35 @@ Module Outils
     End Sub
 
     ''' <summary>
+    ''' Runs Action while 127.0.0.1:8765 answers Corps to every request, in place of the stand-in
+    ''' server.
+    ''' </summary>
+    Sub AvecReponse(ByVal Corps As String, ByVal Action As Action)
+        SansServeur(Sub()
+                        Dim Ecouteur As New Net.HttpListener
+                        Ecouteur.Prefixes.Add("http://127.0.0.1:8765/")
+                        Ecouteur.Start()
+                        Dim Repondre As AsyncCallback = Nothing
+                        Repondre = Sub(Appel)
+                                       Try
+                                           Dim Contexte = Ecouteur.EndGetContext(Appel)
+                                           Ecouteur.BeginGetContext(Repondre, Nothing)
+                                           Dim Octets = Text.Encoding.UTF8.GetBytes(Corps)
+                                           Contexte.Response.OutputStream.Write(Octets, 0, Octets.Length)
+                                           Contexte.Response.Close()
+                                       Catch ex As Exception
+                                       End Try
+                                   End Sub
+                        Ecouteur.BeginGetContext(Repondre, Nothing)
+                        Try
+                            Action()
+                        Finally
+                            Ecouteur.Close()
+                        End Try
+                    End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Raises an event of a control through its protected On... method, as a user's action does.
     ''' </summary>
     Sub Declencher(ByVal Controle As Control, ByVal Methode As String, ByVal Args As EventArgs)

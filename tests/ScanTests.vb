@@ -51,6 +51,11 @@ Public Class ScanTests
                  F.TextBoxEan.Text = " "
                  F.ButtonValider.PerformClick()
                  Assert.Equal("temporairement indisponible", F.lbResultScan.Text)
+                 ' A reply of another shape, without the search result, is no record either.
+                 F.TextBoxEan.Text = "3760123450012"
+                 AvecReponse("{""ItemsResult"": {""Items"": [{""ASIN"": ""B000000001"", ""DetailPageURL"": ""http://127.0.0.1:8765/dp/1001"", ""ItemInfo"": {""Title"": {""DisplayValue"": ""Nuit Blanche"", ""Locale"": ""fr_FR""}}}]}}", Sub() F.ButtonValider.PerformClick())
+                 Assert.Equal("Fiche introuvable", F.lbResultScan.Text)
+                 Assert.True(F.ButtonValider.Enabled And F.TextBoxEan.Enabled)
                  Assert.Equal("0", GetSetting("pctd", "ListItem", "NBL"))
                  F.Close()
                  End Sub)
