@@ -111,9 +111,9 @@ Private routine_en_cours As Boolean
                 PictureBoxPellicule.Visible = False
                 dtods.NB_REQUETES = 0
                 Requete = "type=release_title"
-                If TextBoxArtiste.Text <> "" Then Requete = Requete & "&artist=" & Trim(TextBoxArtiste.Text)
-                If TextBoxAlbum.Text <> "" Then Requete = Requete & "&title=" & Trim(TextBoxAlbum.Text)
-                If TextBoxAnnee.Text <> "" Then Requete = Requete & "&year=" & Trim(TextBoxAnnee.Text)
+                If TextBoxArtiste.Text <> "" Then Requete = Requete & "&artist=" & Uri.EscapeDataString(Trim(TextBoxArtiste.Text))
+                If TextBoxAlbum.Text <> "" Then Requete = Requete & "&title=" & Uri.EscapeDataString(Trim(TextBoxAlbum.Text))
+                If TextBoxAnnee.Text <> "" Then Requete = Requete & "&year=" & Uri.EscapeDataString(Trim(TextBoxAnnee.Text))
                 ' per_page comes from NbMaxiResults. The year is added only when the field is not
                 ' empty.
                 Requete = Requete & "&per_page=" & NbMaxi

@@ -18,6 +18,11 @@ Public Class RechercheTests
                  Assert.Equal("CD, Album", G.Rows(1).Cells("Support").Value)
                  Assert.NotNull(G.Rows(1).Cells("Image").Value)
                  Assert.False(F.PictureBox6.Visible)
+                 ' "&" stays in the title asked for.
+                 F.TextBoxArtiste.Text = ""
+                 F.TextBoxAlbum.Text = "nuit & jour"
+                 Assert.Equal({"Importation"}, Dialogues(Sub() F.OkBouton.PerformClick()))
+                 Assert.Equal("Nuit & Jour", F.FrmIMPORT_DSC.TxtTitre.Text)
                  F.Close()
                  End Sub)
     End Sub
