@@ -93,6 +93,10 @@ Public Class RechercheTests
                  F.TextBoxArtiste.Text = "voyageurs"
                  SansServeur(Sub() F.OkBouton.PerformClick())
                  Assert.Equal("Recherche temporairement impossible", F.lbresult.Text)
+                 ' As after a search without result, the next focus on the artist clears the fields.
+                 Declencher(F.TextBoxArtiste, "OnGotFocus", EventArgs.Empty)
+                 Assert.Equal("", F.TextBoxArtiste.Text)
+                 F.TextBoxArtiste.Text = "voyageurs"
                  F.OkBouton.PerformClick()
                  Dim G = Grille(F)
                  G.CurrentCell = G.Rows(0).Cells("Titre")
