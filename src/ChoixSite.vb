@@ -400,7 +400,8 @@ Private routine_en_cours As Boolean
 
     Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         ' This guard lets only one selection happen per search. OkBouton_Click resets it to False.
-        If FILM_CHOISI = True Then
+        ' A double-click on the header of an empty list has no current row to pick.
+        If FILM_CHOISI = True Or DataGridView1.CurrentRow Is Nothing Then
             Exit Sub
         End If
         FILM_CHOISI = True
@@ -411,7 +412,8 @@ Private routine_en_cours As Boolean
 
     Private Sub DataGridView1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If FILM_CHOISI = True Then
+            ' An empty list has no current row: there is nothing to pick.
+            If FILM_CHOISI = True Or DataGridView1.CurrentRow Is Nothing Then
                 Exit Sub
             End If
             FILM_CHOISI = True

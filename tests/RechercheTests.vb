@@ -31,6 +31,8 @@ Public Class RechercheTests
     Sub Le_double_clic_remplit_la_fiche_d_import_une_seule_fois()
         Executer(Sub()
                  Dim F = Ouvrir()
+                 ' Enter on the empty list picks nothing.
+                 Declencher(Grille(F), "OnKeyDown", New KeyEventArgs(Keys.Enter))
                  F.TextBoxArtiste.Text = "voyageurs"
                  F.OkBouton.PerformClick()
                  Dim G = Grille(F)
