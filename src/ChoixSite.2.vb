@@ -48,9 +48,10 @@ Partial Public Class ChoixSite
         requestPage.Timeout = 7000
         Dim sDataStream As System.IO.Stream
         Dim sReader As System.IO.StreamReader
+        Dim response As System.Net.WebResponse = Nothing
 
         Try
-            Dim response As System.Net.WebResponse = requestPage.GetResponse()
+            response = requestPage.GetResponse()
             sDataStream = response.GetResponseStream()
             sReader = New System.IO.StreamReader(sDataStream)
             myPageHTML = sReader.ReadToEnd()
@@ -58,6 +59,8 @@ Partial Public Class ChoixSite
             response.Close()
 
         Catch ex As Exception
+            ' A read that fails after the reply came still releases the connection.
+            If response IsNot Nothing Then response.Close()
             ' Every exit path re-enables, clears and focuses the barcode box so the next disc can
             ' be scanned straight away.
             TextBoxEan.Enabled = True
@@ -398,15 +401,17 @@ Partial Public Class ChoixSite
         Dim wb As New System.Net.WebClient
         ' A URL of 5 characters or fewer counts as no image.
         If stock_url.Length > 5 Then
+            Dim stream As System.IO.Stream = Nothing
             Try
-                Dim stream As System.IO.Stream = wb.OpenRead(stock_url)
+                stream = wb.OpenRead(stock_url)
                 FrmIMPORT_DSC.PictureBoxLivre.Image = System.Drawing.Image.FromStream(stream)
                 stream.Dispose()
             Catch ex As Exception
+                If stream IsNot Nothing Then stream.Dispose()
                 FrmIMPORT_DSC.PictureBoxLivre.Image = Nothing
             End Try
-            wb.Dispose()
         End If
+        wb.Dispose()
         ' The checkbox follows whether an image actually loaded, so a failed download leaves it
         ' unchecked.
         FrmIMPORT_DSC.CheckImage.Checked = FrmIMPORT_DSC.PictureBoxLivre.Image IsNot Nothing

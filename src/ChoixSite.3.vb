@@ -284,11 +284,12 @@ Partial Public Class ChoixSite
                     stream.Dispose()
 
                 Catch ex As Exception
+                    If Not IsNothing(stream) Then stream.Dispose()
                     FrmIMPORT_DSC.PictureBoxLivre.Image = Nothing
                 End Try
-                WC.Dispose()
 
             End If
+            WC.Dispose()
 
             If Not IsNothing(FrmIMPORT_DSC.PictureBoxLivre.Image) Then
                 FrmIMPORT_DSC.CheckImage.Checked = True

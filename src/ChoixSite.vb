@@ -315,6 +315,7 @@ Private routine_en_cours As Boolean
         bmp.MakeTransparent(Color.White)
         e.Graphics.Clear(PictureBox6.BackColor)
         e.Graphics.DrawImage(bmp, New Point(0, 0))
+        bmp.Dispose()
     End Sub
     Private Sub Animate(o As Object, e As EventArgs)
         PictureBox6.Invalidate()
