@@ -225,9 +225,10 @@ Partial Public Class ChoixSite
                                                             indextitre += 1
                                                             is_numtrack += 1
 
-                                                            ' LeTableau accepts indices 0 to 100 in each
-                                                            ' dimension. This caps the disc number and the
-                                                            ' per-disc track index.
+                                                            ' LeTableau starts with indices 0 to 100 in each
+                                                            ' dimension. This caps the disc number; a disc
+                                                            ' with more tracks widens the track index.
+                                                            If indextitre > UBound(LeTableau, 2) Then ReDim Preserve LeTableau(100, indextitre)
                                                             LeTableau(Is_numdisque, indextitre) = ChildTrackTitre.InnerText
                                                             ' Each title is cut to its first 255 characters
                                                             ' before it is stored and shown.
