@@ -456,11 +456,11 @@ Partial Public Class ChoixSite
         FrmIMPORT_DSC.CheckPrix.Checked = (stock_prix <> "")
 
         ' Unlike the other fields, a link longer than MaxLength is not cut. It is left out of the
-        ' box.
+        ' box, and its check box follows the box.
         If stock_lien.Length <= FrmIMPORT_DSC.TextURL.MaxLength Then
             FrmIMPORT_DSC.TextURL.Text = stock_lien
         End If
-        FrmIMPORT_DSC.CheckLien.Checked = (stock_lien <> "")
+        FrmIMPORT_DSC.CheckLien.Checked = (FrmIMPORT_DSC.TextURL.Text <> "")
 
 
         'importation de l'ean

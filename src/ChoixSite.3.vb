@@ -417,11 +417,11 @@ Partial Public Class ChoixSite
                 End If
             End If
 
-            ' A link longer than MaxLength is left out rather than cut. CheckLien still follows
-            ' Lien, not the box.
+            ' A link longer than MaxLength is left out rather than cut. CheckLien follows the box,
+            ' so a link left out is not imported.
             If Lien.Length <= FrmIMPORT_DSC.TextURL.MaxLength Then FrmIMPORT_DSC.TextURL.Text = Lien
 
-            If Lien <> "" Then
+            If FrmIMPORT_DSC.TextURL.Text <> "" Then
                 FrmIMPORT_DSC.CheckLien.Checked = True
             Else
                 FrmIMPORT_DSC.CheckLien.Checked = False

@@ -132,7 +132,7 @@ Partial Public Class ChoixSite
         FrmIMPORT_DSC.CheckPrix.Checked = False
 
         If stock_lien <> "" And Len(stock_lien) <= FrmIMPORT_DSC.TextURL.MaxLength Then FrmIMPORT_DSC.TextURL.Text = stock_lien
-        FrmIMPORT_DSC.CheckLien.Checked = (stock_lien <> "")
+        FrmIMPORT_DSC.CheckLien.Checked = (FrmIMPORT_DSC.TextURL.Text <> "")
 
         If stock_ean <> "" Then FrmIMPORT_DSC.TextISBN.Text = Mid(stock_ean, 1, FrmIMPORT_DSC.TextISBN.MaxLength)
         FrmIMPORT_DSC.CheckISBN.Checked = (stock_ean <> "")
