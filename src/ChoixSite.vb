@@ -32,7 +32,7 @@ Private routine_en_cours As Boolean
     Friend WithEvents Seq As DataGridViewTextBoxColumn
     Friend WithEvents Image As DataGridViewImageColumn
 
-    Private Sub Button5_Click_6(sender As Object, e As EventArgs) Handles Button5.Click
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         If Accueil.CHAINE_CONNECTEUR.Contains("apple") Then
             MsgBox("connecteur suspendu")
         Else
@@ -46,7 +46,7 @@ Private routine_en_cours As Boolean
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles ButtonAide.Click, ButtonAide_TMDb.Click
+    Private Sub ButtonAide_Click(sender As Object, e As EventArgs) Handles ButtonAide.Click, ButtonAide_TMDb.Click
         Help.ShowHelp(Me, "Aide-Ma-CdthequePro.chm", HelpNavigator.Topic, "html/ImportInternet.htm")
     End Sub
 
@@ -307,7 +307,7 @@ Private routine_en_cours As Boolean
     End Sub
 
 
-    Private Sub PictureBox6Paint(sender As Object, e As PaintEventArgs) Handles PictureBox6.Paint
+    Private Sub PictureBox6_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox6.Paint
         ' This advances the animation frames of anim. Each paint then draws a copy with white made
         ' transparent.
         ImageAnimator.UpdateFrames()
