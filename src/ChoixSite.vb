@@ -66,7 +66,6 @@ Private routine_en_cours As Boolean
         Accueil.savcleglo(Trim(NL_GLOBAL.ToString()))
         NL_TODAY = CInt(Val(GetSetting("pctd", "ListItem", "NBL", "0")) + 1)
         SaveSetting("pctd", "ListItem", "NBL", Trim(NL_TODAY.ToString()))
-        Dim Nb As Integer
         Dim NbMaxi, Requete, Artiste, TitreAlbum, UrlAlbum, Titre As String
         Dim i As Integer
         ' This applies to every copy. From the 999th click on, the Else branch never runs, so no
@@ -103,7 +102,6 @@ Private routine_en_cours As Boolean
                 lbresult.Visible = False
                 Cursor.Current = Cursors.WaitCursor
                 Application.DoEvents()
-                Nb = 0
                 NbMaxi = Trim(NbMaxiResults.Value.ToString())
                 PictureBox6.Visible = True
                 Application.DoEvents()
@@ -121,7 +119,6 @@ Private routine_en_cours As Boolean
                 Dim Pochette As System.Drawing.Image
                 Dim NbTrouves As Integer
                 Try
-                    albums = New Object
                     albums = dtods.getAlbumOrArtist(Requete)
                 Catch ex As Exception
                     lbresult.Text = "Recherche temporairement impossible"
@@ -147,7 +144,7 @@ Private routine_en_cours As Boolean
                         NbMaxiResults.Visible = False
                         ButtonAide_TMDb.Visible = False
                     End If
-                    Dim UrlBase, UrlDetail, LabelDisque, FormatDisque As String
+                    Dim UrlBase, UrlDetail, FormatDisque As String
                     ' A missing key throws, which is caught as "". master_url is preferred and
                     ' resource_url is the fallback.
                     Try
@@ -170,14 +167,13 @@ Private routine_en_cours As Boolean
                     Artiste = RecupererArtisteFromTitre(Titre, UrlAlbum, TitreAlbum)
                     UrlBase = Accueil.PrintSc("[knio://utj.[cl_mdf.Zif/")
                     UrlDetail = CStr(UrlBase & albums.Item(i)("uri"))
-                    LabelDisque = CStr(dtods.GetTableToText(Convert.ToString(albums.Item(i)("label"))))
-                    FormatDisque = CStr(dtods.GetTableToText(Convert.ToString(albums.Item(i)("format"))))
+                    FormatDisque = dtods.GetTableToText(Convert.ToString(albums.Item(i)("format")))
                     Pochette = dtods.GetImageFromUrl(CStr(albums.Item(i)("thumb")))
                     ' Japanese releases are skipped, but i still advances, so Seq stays i + 1 and
                     ' later maps back to the same position in albums. Example: if item 2 is
                     ' skipped, the row showing item 3 keeps Seq 4 and selects albums(3).
                     If albums.Item(i)("country") <> "Japan" Then
-                        DataGridView1.Rows.Add((i + 1).ToString(), Pochette, Artiste, TitreAlbum, albums.Item(i)("year"), dtods.GetTableToText(Convert.ToString(albums.Item(i)("format"))))
+                        DataGridView1.Rows.Add((i + 1).ToString(), Pochette, Artiste, TitreAlbum, albums.Item(i)("year"), FormatDisque)
                         Application.DoEvents()
                         NbTrouves += 1
                     End If
