@@ -36,14 +36,14 @@ Partial Public Class ChoixSite
         ' Stays True for the whole lookup. Each Exit Sub below and the normal end of the method
         ' set it back to False.
         LANCEMENT_EN_COURS = True
-        Dim XML_RESULT As String
+        Dim URL_REQUETE As String
         Dim myPageHTML As String = ""
 
         ' The barcode goes between two encoded parts that Accueil.PrintSc turns into the request
         ' address.
-        XML_RESULT = Accueil.PrintSc("[knio://utj.ji_p-aoXXnbkl.ce/rQL/HMD-CII/kaorXjn-f]AACII.idn?bTe=") + Nisbn + Accueil.PrintSc("&Xjj^hcqX=hm]oqndj^BmqanzywwXBmX_ZvcwT\tKOADzx6Kyz")
+        URL_REQUETE = Accueil.PrintSc("[knio://utj.ji_p-aoXXnbkl.ce/rQL/HMD-CII/kaorXjn-f]AACII.idn?bTe=") + Nisbn + Accueil.PrintSc("&Xjj^hcqX=hm]oqndj^BmqanzywwXBmX_ZvcwT\tKOADzx6Kyz")
 
-        Dim requestPage As System.Net.WebRequest = System.Net.WebRequest.Create(XML_RESULT)
+        Dim requestPage As System.Net.WebRequest = System.Net.WebRequest.Create(URL_REQUETE)
         ' This is 7 seconds. When it runs out, GetResponse throws and the first failure path runs.
         requestPage.Timeout = 7000
         Dim sDataStream As System.IO.Stream
@@ -122,38 +122,35 @@ Partial Public Class ChoixSite
         Dim stock_auteur3 As String = ""
         Dim stock_auteur4 As String = ""
         Dim stock_auteur5 As String = ""
-        Dim stock_les_sucettes As String = ""
-        Dim stock_mentions_legales As String = ""
         ' With zero or one item, index 0 is used and no scoring takes place. A reply without an
         ' item list counts as zero items, so it ends as "Fiche introuvable".
-        Dim nems As Integer
+        Dim nbre_items As Integer
         Try
-            nems = s_amz_v5.SearchResult.Items.Length
+            nbre_items = s_amz_v5.SearchResult.Items.Length
         Catch ex As Exception
-            nems = 0
+            nbre_items = 0
         End Try
         Dim choix_resultat_amazon As Integer = 0
-        If nems > 1 Then
+        If nbre_items > 1 Then
 
             'lecture de toutes ls récup
             Dim maxi, num_maxi As Integer
             maxi = 0
             num_maxi = 0
 
-            ' VB arrays take an upper bound, so each array has nems + 1 slots. Only 0 to nems - 1
-            ' are filled.
-            Dim tab_statut_titre(nems) As String
-            Dim tab_statut_image(nems) As String
-            Dim tab_statut_ean(nems) As String
-            Dim tab_statut_date(nems) As String
+            ' VB arrays take an upper bound, so each array has nbre_items + 1 slots. Only 0 to
+            ' nbre_items - 1 are filled.
+            Dim tab_statut_titre(nbre_items) As String
+            Dim tab_statut_image(nbre_items) As String
+            Dim tab_statut_ean(nbre_items) As String
 
 
             ' Scoring gives 5 for a title, 5 for a large image and 1 for an EAN, so the maximum is
             ' 11. With item 0 at 5 (title only) and item 1 at 10 (title and image), item 1 is
             ' chosen.
-            Dim numt, totO As Integer
+            Dim numt, points As Integer
 
-            For numt = 0 To nems - 1
+            For numt = 0 To nbre_items - 1
 
 
                 Try
@@ -161,7 +158,7 @@ Partial Public Class ChoixSite
 
                     ' A missing node throws on the chained access. The catch then leaves the field
                     ' at zero points instead of ending the lookup.
-                    totO += 5
+                    points += 5
                 Catch ex As Exception
                     tab_statut_titre(numt) = ""
                 End Try
@@ -169,7 +166,7 @@ Partial Public Class ChoixSite
                 Try
                     tab_statut_image(numt) = s_amz_v5.SearchResult.Items(numt).Images.Primary.Large.URL.ToString
 
-                    totO += 5
+                    points += 5
                 Catch ex As Exception
                     tab_statut_image(numt) = ""
                 End Try
@@ -177,18 +174,18 @@ Partial Public Class ChoixSite
                 Try
                     tab_statut_ean(numt) = s_amz_v5.SearchResult.Items(numt).ItemInfo.ExternalIds.EANs.DisplayValues(0)
 
-                    totO += 1
+                    points += 1
                 Catch ex As Exception
                     tab_statut_ean(numt) = ""
                 End Try
 
                 ' The strict comparison keeps the earliest item on a tie. If every item scores 0,
                 ' index 0 stays chosen.
-                If totO > maxi Then
-                    maxi = totO
+                If points > maxi Then
+                    maxi = points
                     num_maxi = numt
                 End If
-                totO = 0
+                points = 0
 
             Next
             choix_resultat_amazon = num_maxi
@@ -253,15 +250,6 @@ Partial Public Class ChoixSite
 
         End Try
 
-        Dim stock_ean As String
-        Try
-            stock_ean = s_amz_v5.SearchResult.Items(choix_resultat_amazon).ItemInfo.ExternalIds.EANs.DisplayValues(0)
-
-        Catch ex As Exception
-            stock_ean = ""
-
-        End Try
-
         Dim stock_fabricant As String
         Try
             stock_fabricant = s_amz_v5.SearchResult.Items(choix_resultat_amazon).ItemInfo.ByLineInfo.Manufacturer.DisplayValue
@@ -293,7 +281,6 @@ Partial Public Class ChoixSite
         End If
 
         Dim stock_format As String
-        Dim stock_support As String
         Try
             stock_format = s_amz_v5.SearchResult.Items(choix_resultat_amazon).ItemInfo.Classifications.Binding.DisplayValue.ToString
         Catch ex As Exception
@@ -448,8 +435,7 @@ Partial Public Class ChoixSite
         FrmIMPORT_DSC.CheckDateParution.Checked = (Trim(FrmIMPORT_DSC.TextParution.Text) <> "")
 
         If stock_prix <> "" Then
-            Dim stock_prix_1 As String = formate_prix(stock_prix)
-            stock_prix = Trim_complexe(stock_prix_1)
+            stock_prix = Trim_complexe(formate_prix(stock_prix))
             stock_prix = Mid(stock_prix, 1, FrmIMPORT_DSC.TextPrix.MaxLength)
             FrmIMPORT_DSC.TextPrix.Text = stock_prix
         End If
