@@ -22,13 +22,12 @@ Partial Public Class ChoixSite
             Dim Lien As String = ""
             Dim ImageJacket As String = ""
             Dim Auteur As String = ""
-            Dim hashAuteur As String = ""
+            Dim dernierAuteur As String = ""
             Dim ItemPrice As String = ""
             Dim ReleaseDate As String = ""
             Dim ReleaseDateItems As String = ""
             Dim Titre As String = ""
-            Dim numdissimple As String = ""
-            Dim is_count_track As String = ""
+            Dim is_nb_disques As String = ""
             Dim Genre As String
             Dim Label As String
             Dim ItemSupport As String
@@ -78,34 +77,34 @@ Partial Public Class ChoixSite
 
                     If NodeEnfant.LocalName = "ItemAttributes" Then
 
-                        For Each NetteteNode In NodeEnfant.ChildNodes
+                        For Each AttributNode In NodeEnfant.ChildNodes
 
-                            If NetteteNode.LocalName = "Creator" Then
+                            If AttributNode.LocalName = "Creator" Then
                                 ' Only creators with the role "Interprète principal" are kept.
-                                ' hashAuteur holds only the last name added, so only consecutive
+                                ' dernierAuteur holds only the last name added, so only consecutive
                                 ' repeats are dropped: A, A, B gives "A, B", but A, B, A gives "A,
                                 ' B, A".
-                                If NetteteNode.Attributes.ItemOf("Role").Value = "Interprète principal" Then
+                                If AttributNode.Attributes.ItemOf("Role").Value = "Interprète principal" Then
                                     If Auteur = "" Then
-                                        Auteur = NetteteNode.InnerText
-                                        hashAuteur = Auteur
+                                        Auteur = AttributNode.InnerText
+                                        dernierAuteur = Auteur
                                     Else
-                                        If NetteteNode.InnerText <> hashAuteur Then
-                                            Auteur &= ", " & NetteteNode.InnerText
-                                            hashAuteur = NetteteNode.InnerText
+                                        If AttributNode.InnerText <> dernierAuteur Then
+                                            Auteur &= ", " & AttributNode.InnerText
+                                            dernierAuteur = AttributNode.InnerText
                                         End If
                                     End If
                                 End If
                             End If
 
-                            If NetteteNode.LocalName = "ReleaseDate" Then ReleaseDate = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "Title" Then Titre = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "Genre" Then Genre = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "Label" Then Label = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "Binding" Then ItemSupport = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "NumberOfItems" Then is_count_track = NetteteNode.InnerText
-                            If NetteteNode.LocalName = "ListPrice" Then
-                                For Each ChildPrice In NetteteNode.ChildNodes
+                            If AttributNode.LocalName = "ReleaseDate" Then ReleaseDate = AttributNode.InnerText
+                            If AttributNode.LocalName = "Title" Then Titre = AttributNode.InnerText
+                            If AttributNode.LocalName = "Genre" Then Genre = AttributNode.InnerText
+                            If AttributNode.LocalName = "Label" Then Label = AttributNode.InnerText
+                            If AttributNode.LocalName = "Binding" Then ItemSupport = AttributNode.InnerText
+                            If AttributNode.LocalName = "NumberOfItems" Then is_nb_disques = AttributNode.InnerText
+                            If AttributNode.LocalName = "ListPrice" Then
+                                For Each ChildPrice In AttributNode.ChildNodes
                                     If ChildPrice.LocalName = "FormattedPrice" Then ItemPrice = ChildPrice.InnerText
                                 Next
                             End If
@@ -126,7 +125,6 @@ Partial Public Class ChoixSite
                             If ChildItem.LocalName = "ItemAttributes" Then
                                 For Each ChildItem_ItemAttribute In ChildItem.ChildNodes
 
-                                    If ChildItem_ItemAttribute.LocalName = "RunningTime" Then numdissimple = ChildItem_ItemAttribute.InnerText
                                     If ChildItem_ItemAttribute.LocalName = "ReleaseDate" Then ReleaseDateItems = ChildItem_ItemAttribute.InnerText
                                 Next
 
@@ -213,7 +211,7 @@ Partial Public Class ChoixSite
                                         ' between 1 and Val(NumberOfItems). When NumberOfItems is
                                         ' missing, Val("") is 0 and no track rows are added at
                                         ' all.
-                                        For Is_numdisque = 1 To Val(is_count_track)
+                                        For Is_numdisque = 1 To Val(is_nb_disques)
                                             If ChildTracks.Attributes.ItemOf("Number").Value = Trim(Is_numdisque.ToString) Then
                                                 For Each ChildTrack In ChildTracks.ChildNodes
                                                     If ChildTrack.LocalName = "Track" Then
@@ -350,14 +348,14 @@ Partial Public Class ChoixSite
             End If
 
 
-            If is_count_track <> "" Then
+            If is_nb_disques <> "" Then
                 ' Val keeps only the leading number. "2" stays "2", and non-numeric text becomes
                 ' "0" but is still shown and checked.
-                is_count_track = Trim(Val(is_count_track).ToString)
-                FrmIMPORT_DSC.txtnbDisques.Text = is_count_track
+                is_nb_disques = Trim(Val(is_nb_disques).ToString)
+                FrmIMPORT_DSC.txtnbDisques.Text = is_nb_disques
             End If
 
-            If is_count_track <> "" Then
+            If is_nb_disques <> "" Then
                 FrmIMPORT_DSC.ChecknbDisques.Checked = True
             Else
                 FrmIMPORT_DSC.ChecknbDisques.Checked = False
